@@ -2,7 +2,7 @@
 ''' Holds the banned registration words in encoded form and the check that compares a handle name
 ''' against them.
 ''' </summary>
-Module ngidl
+Public Module ngidl
 
     ''' <summary>
     ''' Entries must be uppercase hex exactly as chkngidl builds it, because the lookup compares
@@ -175,6 +175,12 @@ Module ngidl
                             "919E9D9D969ACDCFCFC7", _
                             "dummycode"}
 
+    ''' <summary>
+    ''' Makes the ANSI code pages, 932 among them, available to Asc in chkngidl.
+    ''' </summary>
+    Sub New()
+        System.Text.Encoding.RegisterProvider(System.Text.CodePagesEncodingProvider.Instance)
+    End Sub
 
     ''' <summary>
     ''' Returns the one-based position of the matching entry, or zero when none matches. Only an
