@@ -191,20 +191,20 @@ Public Module ngidl
     Public Function chkngidl(ByVal hanid As String) As Integer
 
         Dim temp As String = ""
-        For Each word As Char In hanid
+        For Each character As Char In hanid
             ' Asc uses the system ANSI code page, so which branch a character takes depends on
             ' that code page. Any result outside 0 to 255, including a negative one for a
             ' double-byte character, goes to the four-digit branch.
-            If Asc(word) >> 8 = 0 Then
+            If Asc(character) >> 8 = 0 Then
                 ' A single-byte code is inverted and written as exactly two hex digits. For
                 ' example, &HF5 Xor &HFF is &H0A; Hex gives "A", which is padded to "0A".
-                temp = temp & Right("0" & Hex(Asc(word) Xor &HFF), 2)
+                temp = temp & Right("0" & Hex(Asc(character) Xor &HFF), 2)
             Else
                 ' Other characters use their UTF-16 code unit, inverted and padded to four hex
                 ' digits. For example, &H1234 Xor &HFFFF gives "EDCB". A character outside the
                 ' Basic Multilingual Plane is a surrogate pair, so it produces two four-digit
                 ' groups.
-                temp = temp & Right("000" & Hex(AscW(word) Xor &HFFFF), 4)
+                temp = temp & Right("000" & Hex(AscW(character) Xor &HFFFF), 4)
             End If
         Next
 
