@@ -190,7 +190,7 @@ Public Module ngidl
     ''' </summary>
     Public Function chkngidl(ByVal hanid As String) As Integer
 
-        Dim temp As String = ""
+        Dim encoded As String = ""
         For Each character As Char In hanid
             ' Asc uses the system ANSI code page, so which branch a character takes depends on
             ' that code page. Any result outside 0 to 255, including a negative one for a
@@ -198,19 +198,19 @@ Public Module ngidl
             If Asc(character) >> 8 = 0 Then
                 ' A single-byte code is inverted and written as exactly two hex digits. For
                 ' example, &HF5 Xor &HFF is &H0A; Hex gives "A", which is padded to "0A".
-                temp = temp & Right("0" & Hex(Asc(character) Xor &HFF), 2)
+                encoded = encoded & Right("0" & Hex(Asc(character) Xor &HFF), 2)
             Else
                 ' Other characters use their UTF-16 code unit, inverted and padded to four hex
                 ' digits. For example, &H1234 Xor &HFFFF gives "EDCB". A character outside the
                 ' Basic Multilingual Plane is a surrogate pair, so it produces two four-digit
                 ' groups.
-                temp = temp & Right("000" & Hex(AscW(character) Xor &HFFFF), 4)
+                encoded = encoded & Right("000" & Hex(AscW(character) Xor &HFFFF), 4)
             End If
         Next
 
         ' IndexOf returns -1 when there is no match, so adding one gives zero for an allowed name
         ' and shifts a match at index 0 to 1.
-        Return Array.IndexOf(登録禁止語句, temp) + 1
+        Return Array.IndexOf(登録禁止語句, encoded) + 1
 
     End Function
 
